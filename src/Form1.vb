@@ -39,7 +39,7 @@ Public Class Form1
         Try
             Label_Stat.Text = "Descargando"
             Label_Stat.Refresh()
-            My.Computer.Network.DownloadFile("https://www.updates.example/Programs/GestorLEX.exe", dirtis & questi)
+            My.Computer.Network.DownloadFile(Configuration.ConfigurationManager.AppSettings("UpdateUrl"), dirtis & questi)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

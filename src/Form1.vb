@@ -42,6 +42,7 @@ Public Class Form1
             My.Computer.Network.DownloadFile(Configuration.ConfigurationManager.AppSettings("UpdateUrl"), dirtis & questi)
         Catch ex As Exception
             MsgBox(ex.Message)
+            End
         End Try
 
         Label_Stat.Text = "Ok"

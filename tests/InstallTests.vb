@@ -9,7 +9,7 @@ Public Class InstallTests
     ReadOnly Started As New List(Of Process)
 
     Function Install(Optional url As String = "") As Process
-        Dim info As New ProcessStartInfo("bash", Top & "/start.sh") With {.WorkingDirectory = Work}
+        Dim info As New ProcessStartInfo("bash", Top & "/start.sh") With {.WorkingDirectory = Work, .RedirectStandardOutput = True}
         info.Environment("HOME") = Work
         info.Environment("URL") = url
         Started.Add(Process.Start(info))
@@ -63,10 +63,12 @@ Public Class InstallTests
         Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         listener.Start()
         listener.Stop()
-        Install($"http://127.0.0.1:{CType(listener.LocalEndpoint, Net.IPEndPoint).Port}/")
+        Dim installer = Install($"http://127.0.0.1:{CType(listener.LocalEndpoint, Net.IPEndPoint).Port}/")
         Dim box = Process.Start("timeout", "30 xdotool search --sync --name ^GestorLEXInstall$ key --window %1 Return")
         box.WaitForExit()
         Assert.Equal(0, box.ExitCode)
+        Assert.True(installer.WaitForExit(30000))
+        Assert.DoesNotContain("Exception", installer.StandardOutput.ReadToEnd())
         Assert.False(File.Exists(Exe))
     End Sub
 

@@ -6,25 +6,25 @@ Public Class Form1
             Label_Stat.Text = "Esperando cerrar GestorLEX"
             Application.DoEvents()
         End While
-        Dim dirtis As String = "C:\GestorLEX"
+        Dim installDir As String = "C:\GestorLEX"
         Try
-            MkDir(dirtis)
+            MkDir(installDir)
         Catch ex As Exception
 
         End Try
 
         Label_Stat.Text = "Creando Acceso"
         Label_Stat.Refresh()
-        Dim questi As String = "\GestorLEX.exe"
-        If IO.File.Exists(dirtis & questi) Then
-            IO.File.Delete(dirtis & questi)
+        Dim exeName As String = "\GestorLEX.exe"
+        If IO.File.Exists(installDir & exeName) Then
+            IO.File.Delete(installDir & exeName)
         Else
-            ' Crear acceso en Escritorio'
+            ' Crear acceso en Escritorio
             Try
                 Dim WSH As Object
                 WSH = CreateObject("WScript.Shell")
-                Dim MydirPath As String = WSH.SpecialFolders.Item("Desktop")
-                Dim oShellLink = WSH.CreateShortcut(MydirPath & "\GestorLEX.lnk")
+                Dim desktopPath As String = WSH.SpecialFolders.Item("Desktop")
+                Dim oShellLink = WSH.CreateShortcut(desktopPath & "\GestorLEX.lnk")
                 oShellLink.IconLocation = "C:\GestorLEX\GestorLEX.exe, 0"
                 oShellLink.TargetPath = "C:\GestorLEX\GestorLEX.exe"
                 oShellLink.Arguments = ""
@@ -39,7 +39,7 @@ Public Class Form1
         Try
             Label_Stat.Text = "Descargando"
             Label_Stat.Refresh()
-            My.Computer.Network.DownloadFile(Configuration.ConfigurationManager.AppSettings("UpdateUrl"), dirtis & questi)
+            My.Computer.Network.DownloadFile(Configuration.ConfigurationManager.AppSettings("UpdateUrl"), installDir & exeName)
         Catch ex As Exception
             MsgBox(ex.Message)
             End
@@ -48,7 +48,7 @@ Public Class Form1
         Label_Stat.Text = "Ok"
         Label_Stat.Refresh()
 
-        Process.Start(dirtis & questi)
+        Process.Start(installDir & exeName)
         End
 
     End Sub
